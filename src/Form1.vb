@@ -84,12 +84,12 @@ Public Class Form1
 
 
         ' Rebuilding on MouseDown means the menu opening right after shows the windows open at
-        ' that moment; relaxed delegate conversion lets a handler with no parameters be attached.
+        ' that moment.
         AddHandler FullScreenItIcon.MouseDown, AddressOf FullScreenItIcon_Click
         PopulateMenu()
     End Sub
 
-    Sub FullScreenItIcon_Click()
+    Sub FullScreenItIcon_Click(sender As Object, e As EventArgs)
 
         PopulateMenu()
 
@@ -199,7 +199,7 @@ Public Class Form1
     ''' <summary>
     ''' End stops the process at once, without closing forms or raising their closing events.
     ''' </summary>
-    Sub menuExit_Click()
+    Sub menuExit_Click(sender As Object, e As EventArgs)
         End
 
     End Sub
@@ -249,7 +249,7 @@ Public Class Form1
 
     End Sub
 
-    Sub menuFullscreen_Click()
+    Sub menuFullscreen_Click(sender As Object, e As EventArgs)
 
 
     End Sub

@@ -38,6 +38,13 @@ Module Module1
         Public Right As Integer
         Public Bottom As Integer
     End Structure
+    ''' <summary>
+    ''' The Win32 window style bits that Fullscreen and Form1's restore handler set.
+    ''' </summary>
+    Public Enum WindowStyles
+        WS_OVERLAPPEDWINDOW = &HCF0000
+        WS_VISIBLE = &H10000000
+    End Enum
     Public Function SetWindowLongPtr(ByVal hWnd As IntPtr, _
                                  ByVal nIndex As Integer, _
                                  ByVal dwNewLong As IntPtr) As IntPtr
@@ -108,6 +115,7 @@ Module Module1
         End If
     End Sub
 
+    <DllImport("user32.dll")> _
     Private Function GetWindowLong(ByVal hWnd As IntPtr, ByVal nIndex As Integer) As Integer
 
     End Function
