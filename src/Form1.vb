@@ -197,9 +197,11 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' End stops the process at once, without closing forms or raising their closing events.
+    ''' End stops the process at once, without closing forms or raising their closing events, so
+    ''' the tray icon is disposed first; left to its finalizer, it hangs or crashes the exit under Mono.
     ''' </summary>
     Sub menuExit_Click(sender As Object, e As EventArgs)
+        FullScreenItIcon.Dispose()
         End
 
     End Sub

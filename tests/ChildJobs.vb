@@ -17,8 +17,9 @@
         info.RedirectStandardOutput = True
         info.RedirectStandardError = True
         Using child = Process.Start(info)
-            Assert.That(child.WaitForExit(60000), Iz.True)
+            Assert.That(child.WaitForExit(20000), Iz.True)
             Assert.That(child.StandardOutput.ReadToEnd(), Does.Not.Contain("still running"))
+            Assert.That(child.ExitCode, Iz.EqualTo(0))
         End Using
     End Sub
 End Class

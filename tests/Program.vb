@@ -3,8 +3,8 @@ Imports NUnit.Framework.Interfaces
 Imports NUnit.Framework.Internal
 
 ' Runs this assembly's NUnit tests with the framework's own runner (NUnitLite and the console
-' runner are not to be had here) and prints each failure and the closing count. With "--job" it
-' instead does one job in a process of its own, for the jobs that end the process or start others.
+' runner are not to be had here) and prints each failure and the closing count. With "--job exit"
+' it instead does the Exit job, which ends the process, in a process of its own.
 Public Class Program
     Public Shared Function Main(args() As String) As Integer
         If args.Length = 2 AndAlso args(0) = "--job" Then Return ChildJobs.Run(args(1))
