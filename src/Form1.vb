@@ -65,20 +65,19 @@ Public Class Form1
         ' with False does not throw when the value is absent.
         If RunOnStartUp = 1 Then
             Dim key As RegistryKey
-            key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+            key = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
             key.SetValue("Fullscreenit", runAppAs)
             key.Close()
         Else
             Dim key As RegistryKey
-            key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+            key = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
             key.DeleteValue("Fullscreenit", False)
             key.Close()
         End If
 
 
-        ' The relative path is resolved against the current working directory, not the
-        ' executable's folder.
-        FullScreenItIcon.Icon = New System.Drawing.Icon("images\icon.ico")
+        ' The icon is found beside the executable, whatever the working directory is.
+        FullScreenItIcon.Icon = New System.Drawing.Icon(Application.StartupPath + "\images\icon.ico")
         FullScreenItIcon.Visible = True
         FullScreenItIcon.Text = "Fullscreen It!"
 
@@ -97,7 +96,7 @@ Public Class Form1
 
     ''' <summary>
     ''' Builds a new ContextMenuStrip on each call and assigns it to the tray icon in place of the
-    ''' previous one.
+    ''' previous one, which it disposes.
     ''' </summary>
     Sub PopulateMenu()
         On Error Resume Next
@@ -138,12 +137,12 @@ Public Class Form1
         Dim X As Integer
         ' FullscreenedWindows is zero-based, so the 1-to-Count loop reads index X - 1.
         For X = 1 To FullscreenedWindows.Count
-            Dim scanProcess As Process
+            Dim scanProcess As Process = Nothing
             scanProcess = Process.GetProcessById(FullscreenedWindows.Item(X - 1))
             GWL_STYLE = -16
             GWL_EXSTYLE = -20
             hWnd = scanProcess.MainWindowHandle
-            Dim pItem As ToolStripItem
+            Dim pItem As ToolStripItem = Nothing
             pItem = menuRestore.DropDownItems.Add(scanProcess.MainWindowTitle)
             ' The stored id also names the settings section holding this window's saved position.
             pItem.Tag = FullscreenedWindows.Item(X - 1)
@@ -156,13 +155,13 @@ Public Class Form1
         ' is normalized to 0.
         If RunOnStartUp = 1 Then
             Dim key As RegistryKey
-            key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+            key = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
             key.SetValue("Fullscreenit", runAppAs)
             key.Close()
             menuOptions.Checked = True
         Else
             Dim key As RegistryKey
-            key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+            key = Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
             key.DeleteValue("Fullscreenit", False)
             key.Close()
             menuOptions.Checked = False
@@ -173,6 +172,7 @@ Public Class Form1
 
         AddHandler menuExit.Click, AddressOf menuExit_Click
 
+        If FullScreenItIcon.ContextMenuStrip IsNot Nothing Then FullScreenItIcon.ContextMenuStrip.Dispose()
         FullScreenItIcon.ContextMenuStrip = contextMenu
 
 

@@ -32,15 +32,27 @@ End Class
         Dim id = CStr(Process.GetCurrentProcess().Id)
         FullscreenedWindows.Add(id)
         Dim first = PressTray(form)
+        Assert.That(Tags(MenuItem(first, "Restore Window")), Iz.EqualTo({id}))
         FullscreenedWindows.Clear()
         Dim menu = PressTray(form)
         Assert.That(menu, Iz.Not.SameAs(first))
         Assert.That(menu.Items.Cast(Of ToolStripItem)().Select(Function(item) item.Text),
                     Iz.EqualTo({"Fullscreen Window", "Restore Window", "Run On Startup", "&Exit"}))
         Assert.That(Tags(MenuItem(menu, "Fullscreen Window")), Does.Contain(id))
-        Assert.That(Tags(MenuItem(first, "Restore Window")), Iz.EqualTo({id}))
         Assert.That(Tags(MenuItem(menu, "Restore Window")), Iz.Empty)
         Assert.That(MenuItem(menu, "Run On Startup").Checked, Iz.True)
+    End Sub
+
+    <Test> Public Sub StartedFromAnotherFolderAsAtLogonTheTrayIconStillLoads()
+        Dim folder = Environment.CurrentDirectory
+        Environment.CurrentDirectory = IO.Path.GetTempPath()
+        Try
+            Dim atLogon = OpenForm()
+            Assert.That(TrayIcon(atLogon).Icon, Iz.Not.Null)
+            CloseForm(atLogon)
+        Finally
+            Environment.CurrentDirectory = folder
+        End Try
     End Sub
 
     <Test> Public Sub AnyRunOnStartUpOtherThanOneIsOffAndDropsTheRunValue()
@@ -54,6 +66,14 @@ End Class
 
 <TestFixture> Public Class RunOnStartupTests
     Inherits FormFixture
+
+    <Test> Public Sub RunOnStartupRegistersAUserWhoCannotWriteTheMachineRunKey()
+        ' A user without machine rights can't write the machine-wide key; here it is absent.
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(RunKey, False)
+        Microsoft.Win32.Registry.CurrentUser.OpenSubKey(RunKey, True).DeleteValue("Fullscreenit")
+        Assert.That(MenuItem(PressTray(form), "Run On Startup").Checked, Iz.True)
+        Assert.That(RunValue(), Iz.EqualTo(Application.StartupPath & "\fullscreenit.exe"))
+    End Sub
 
     <Test> Public Sub ClickFlipsSavesAndTheNextPressSyncsTheRunKey()
         Dim item = MenuItem(PressTray(form), "Run On Startup")

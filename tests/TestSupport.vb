@@ -10,7 +10,7 @@ Public Module TestSupport
 
     Function OpenForm() As Form1
         ' Windows always has the Run key; Mono's registry has it once it is made.
-        Registry.LocalMachine.CreateSubKey(RunKey).Close()
+        Registry.CurrentUser.CreateSubKey(RunKey).Close()
         Dim form As New Form1
         form.Show()
         Return form
@@ -49,7 +49,7 @@ Public Module TestSupport
     End Function
 
     Function RunValue() As Object
-        Using key = Registry.LocalMachine.OpenSubKey(RunKey)
+        Using key = Registry.CurrentUser.OpenSubKey(RunKey)
             Return key.GetValue("Fullscreenit")
         End Using
     End Function
