@@ -76,7 +76,7 @@ Module Module1
         Dim hWnd As IntPtr
         hWnd = scanProcess.MainWindowHandle
         Dim originalStyle As WindowStyles
-        originalStyle = CType(GetWindowLong(hWnd, CInt(GWL_STYLE)), WindowStyles)
+        originalStyle = CType(GetWindowLong(hWnd, GWL_STYLE), WindowStyles)
 
         'Get current window size and save it.
 
