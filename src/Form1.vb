@@ -131,17 +131,11 @@ Public Class Form1
             Next
         End If
 
-        Dim GWL_STYLE As Integer
-        Dim GWL_EXSTYLE As Integer
-        Dim hWnd As IntPtr
         Dim X As Integer
         ' FullscreenedWindows is zero-based, so the 1-to-Count loop reads index X - 1.
         For X = 1 To FullscreenedWindows.Count
             Dim scanProcess As Process = Nothing
             scanProcess = Process.GetProcessById(FullscreenedWindows.Item(X - 1))
-            GWL_STYLE = -16
-            GWL_EXSTYLE = -20
-            hWnd = scanProcess.MainWindowHandle
             Dim pItem As ToolStripItem = Nothing
             pItem = menuRestore.DropDownItems.Add(scanProcess.MainWindowTitle)
             ' The stored id also names the settings section holding this window's saved position.
@@ -219,8 +213,6 @@ Public Class Form1
         newStyle = WindowStyles.WS_OVERLAPPEDWINDOW Or WindowStyles.WS_VISIBLE
         Dim GWL_STYLE As Integer
         GWL_STYLE = -16
-        Dim GWL_EXSTYLE As Integer
-        GWL_EXSTYLE = -20
         Dim hWnd As IntPtr
         hWnd = scanProcess.MainWindowHandle
         SetWindowLongPtr(hWnd, GWL_STYLE, newStyle)

@@ -71,8 +71,6 @@ Module Module1
         scanProcess = Process.GetProcessById(pID)
         Dim GWL_STYLE As Integer
         GWL_STYLE = -16
-        Dim GWL_EXSTYLE As Integer
-        GWL_EXSTYLE = -20
         Dim hWnd As IntPtr
         hWnd = scanProcess.MainWindowHandle
         Dim originalStyle As WindowStyles
