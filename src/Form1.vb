@@ -84,11 +84,11 @@ Public Class Form1
 
         ' Rebuilding on MouseDown means the menu opening right after shows the windows open at
         ' that moment.
-        AddHandler FullScreenItIcon.MouseDown, AddressOf FullScreenItIcon_Click
+        AddHandler FullScreenItIcon.MouseDown, AddressOf FullScreenItIcon_MouseDown
         PopulateMenu()
     End Sub
 
-    Sub FullScreenItIcon_Click(sender As Object, e As EventArgs)
+    Sub FullScreenItIcon_MouseDown(sender As Object, e As EventArgs)
 
         PopulateMenu()
 
