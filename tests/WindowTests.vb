@@ -29,7 +29,7 @@ Imports System.Runtime.InteropServices
         FullscreenFromTheMenu()
         Assert.That({"height", "width", "posx", "posy"}.Select(Function(key) GetSetting("Fullscreenit", "temp" & id, key)),
                     Iz.EqualTo({"720", "1280", "100", "50"}))
-        Assert.That(GetWindowLong(IntPtr.Zero, -16), Iz.EqualTo(&H10000000))
+        Assert.That(GetWindowLong(IntPtr.Zero, -16), Iz.EqualTo(CInt(WindowStyles.WS_VISIBLE)))
         Assert.That(WindowRect(), Iz.EqualTo({0, 0, Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height}))
         FullscreenFromTheMenu()
         Assert.That(FullscreenedWindows, Iz.EqualTo({id}))
@@ -40,7 +40,7 @@ Imports System.Runtime.InteropServices
         FullscreenedWindows.Add(other)
         FullscreenFromTheMenu()
         MenuItem(PressTray(form), "Restore Window").DropDownItems.Cast(Of ToolStripItem)().First(Function(item) CStr(item.Tag) = id).PerformClick()
-        Assert.That(GetWindowLong(IntPtr.Zero, -16), Iz.EqualTo(&HCF0000 Or &H10000000))
+        Assert.That(GetWindowLong(IntPtr.Zero, -16), Iz.EqualTo(CInt(WindowStyles.WS_OVERLAPPEDWINDOW Or WindowStyles.WS_VISIBLE)))
         Assert.That(WindowRect(), Iz.EqualTo({100, 50, 1380, 770}))
         Assert.That(FullscreenedWindows, Iz.EqualTo({other}))
     End Sub
